@@ -55,9 +55,9 @@ Public Class AuswertungWindow
         If OpenFileDialog1.FileName = "OpenFileDialog1" Then
             MessageBox.Show("Sie haben keine Datei ausgewählt !!!", "Hinweis", MessageBoxButtons.OK, MessageBoxIcon.Warning)
         Else
-            ' Every failure below ends in this one Catch and shows the same hint about choosing an
-            ' Excel file. That includes a region code missing from the list and an unreadable row
-            ' count.
+            ' Every failure below ends in this one Catch, which shows the hint about choosing an
+            ' Excel file together with the message of the exception, e.g. for a region code missing
+            ' from the list or an unreadable row count.
             Try
                 'Oefnen Excelfile als objekt XlBook
                 XlBook = ExcelApp.Workbooks.Open(OpenFileDialog1.FileName)
@@ -116,17 +116,18 @@ Public Class AuswertungWindow
                     XlSheet = Nothing
                     XlBook = Nothing
 
-                    ExcelApp.Quit()
-                    ExcelApp = Nothing
-
                 End If
 
-            Catch
-                MessageBox.Show("Bitte beachten Sie, dass für die Auswertung eine Excel-Datei ausgewählt werden muss.", "Hinweis", MessageBoxButtons.OK, MessageBoxIcon.Warning)
+            Catch ex As Exception
+                MessageBox.Show("Bitte beachten Sie, dass für die Auswertung eine Excel-Datei ausgewählt werden muss." & vbNewLine & vbNewLine & ex.Message, "Hinweis", MessageBoxButtons.OK, MessageBoxIcon.Warning)
 
             End Try
 
         End If
+
+        'Excel auf jedem Weg beenden, auch ohne Datei, ohne Spalte oder nach einem Fehler
+        ExcelApp.Quit()
+        ExcelApp = Nothing
 
     End Sub
 

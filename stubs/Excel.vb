@@ -13,7 +13,15 @@ Namespace Microsoft.Office.Interop.Excel
         Public Property Visible As Boolean
         Public ReadOnly Property Workbooks As New Workbooks
 
+        'Gestartete und noch nicht mit Quit beendete Instanzen, wie die Excel-Prozesse im Task-Manager
+        Public Shared Property Laufend As Integer
+
+        Public Sub New()
+            Laufend += 1
+        End Sub
+
         Public Sub Quit()
+            Laufend -= 1
         End Sub
     End Class
 

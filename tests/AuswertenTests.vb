@@ -6,7 +6,8 @@ Imports NUnit.Framework
 'Browse und Auswerten auf kleinen Arbeitsmappen aus tests/data; was in einer Mappe steht, sagt der Kommentar am Test
 <TestFixture> Public Class AuswertenTests
 
-    Const Hinweis As String = "Bitte beachten Sie, dass für die Auswertung eine Excel-Datei ausgewählt werden muss."
+    'Der Hinweis nach einem Fehler, gefolgt von dessen Meldung
+    Const Hinweis As String = "Bitte beachten Sie, dass für die Auswertung eine Excel-Datei ausgewählt werden muss." & vbNewLine & vbNewLine
 
     'Die vier Anteile und ihre Summe für die Daten von Handel.xlsx
     Private Shared ReadOnly Anteile As String() = {
@@ -19,12 +20,14 @@ Imports NUnit.Framework
 
     Private Fenster As AuswertungWindow
     Private Ordner As String
+    Private ExcelVorher As Integer
 
     <SetUp> Public Sub Vorbereiten()
         'Dezimalpunkt im Bericht, wie auch immer der Rechner eingestellt ist
         Thread.CurrentThread.CurrentCulture = CultureInfo.InvariantCulture
         Ordner = Path.Combine(Path.GetTempPath, Path.GetRandomFileName)
         Directory.CreateDirectory(Ordner)
+        ExcelVorher = Microsoft.Office.Interop.Excel.Application.Laufend
         Fenster = New AuswertungWindow
         Fenster.Show()
     End Sub
@@ -46,6 +49,11 @@ Imports NUnit.Framework
         Return Klicken(Fenster, "AuswertenBtn")
     End Function
 
+    'Jedes Auswerten beendet das Excel, das es gestartet hat
+    Private Sub ExcelBeendet()
+        Assert.That(Microsoft.Office.Interop.Excel.Application.Laufend, [Is].EqualTo(ExcelVorher))
+    End Sub
+
     Private Function Bericht(ByVal Mappe As String) As String
         Return Path.Combine(Ordner, Path.GetFileNameWithoutExtension(Mappe) & "-Auswertung.txt")
     End Function
@@ -57,10 +65,11 @@ Imports NUnit.Framework
     <Test> Public Sub AuswertenSchreibtBericht()
         File.WriteAllText(Bericht("Handel.xlsx"), "alter Bericht")
         'Process.Start scheitert unter Mono 6.8 erst, nachdem der Bericht geschrieben ist
-        Assert.That(Auswerten(Kopieren("Handel.xlsx")), [Is].EqualTo({Hinweis}))
+        Assert.That(Auswerten(Kopieren("Handel.xlsx")), [Is].EqualTo({Hinweis & "Access denied"}))
         Dim Zeilen As String() = File.ReadAllLines(Bericht("Handel.xlsx"))
         Assert.That(Zeilen(0), [Is].EqualTo("Auswertung für das Jahr 2019"))
         Assert.That(Zeilen.Skip(3).Take(6), [Is].EqualTo(Anteile))
+        ExcelBeendet()
     End Sub
 
     <Test> Public Sub BrowseZeigtGewaehltenPfad()
@@ -73,19 +82,22 @@ Imports NUnit.Framework
 
     <Test> Public Sub OhneDateiNurMeldung()
         Assert.That(Klicken(Fenster, "AuswertenBtn"), [Is].EqualTo({"Sie haben keine Datei ausgewählt !!!"}))
+        ExcelBeendet()
     End Sub
 
     'OhneReporter.xlsx: Handel.xlsx, die erste Spalte heißt "Land"
     <Test> Public Sub OhneReporterSpalteKeinBericht()
         Assert.That(Auswerten(Kopieren("OhneReporter.xlsx")), [Is].EqualTo({"Bitte beachten Sie, es ist keine Spalte ""Reporter_code"" vorhanden."}))
         Assert.That(File.Exists(Bericht("OhneReporter.xlsx")), [Is].False)
+        ExcelBeendet()
     End Sub
 
     <Test> Public Sub KeineArbeitsmappeKeinBericht()
         Dim Pfad As String = Path.Combine(Ordner, "Text.xlsx")
         File.WriteAllText(Pfad, "keine Arbeitsmappe")
-        Assert.That(Auswerten(Pfad), [Is].EqualTo({Hinweis}))
+        Assert.That(Auswerten(Pfad), [Is].EqualTo({Hinweis & "Invalid file signature."}))
         Assert.That(File.Exists(Bericht("Text.xlsx")), [Is].False)
+        ExcelBeendet()
     End Sub
 
     'Spalte15.xlsx: Handel.xlsx ohne "Value" und "Year"; die Werte stehen in Spalte 15 unter der Überschrift 2015
@@ -98,7 +110,7 @@ Imports NUnit.Framework
 
     'OhneJahr.xlsx: Handel.xlsx ohne die Spalte "Year"
     <Test> Public Sub OhneJahrSpalteXXXX()
-        Assert.That(Auswerten(Kopieren("OhneJahr.xlsx")), [Is].EqualTo({Hinweis}))
+        Assert.That(Auswerten(Kopieren("OhneJahr.xlsx")), [Is].EqualTo({Hinweis & "Access denied"}))
         Assert.That(File.ReadAllLines(Bericht("OhneJahr.xlsx"))(0), [Is].EqualTo("Auswertung für das Jahr XXXX"))
     End Sub
 
