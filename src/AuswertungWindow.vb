@@ -281,11 +281,11 @@ Public Class AuswertungWindow
         Dim AustraliaAndNewZealand As String = "ANZ"
         Dim CIS As String = "CIS"
         Dim EuropeanUnion28 As String = "EUR"
-        Dim NotIdentifiedCountries As String = "NI4"
+        Dim NewlyIndustrializedAsianCountries As String = "NI4"
         Dim MiddleEastCountries As String = "MEA"
-        Dim NotAvailableExtraRegionCountries As String = "NAX"
+        Dim NorthAmerica As String = "NAX"
         Dim CombinedSpecialCodes As String = "CSC"
-        Dim WorldCHN As String = "WL"
+        Dim World As String = "WL"
 
         'Einzelne Staaten
         Dim Brasilien As String = "BR"
@@ -296,13 +296,13 @@ Public Class AuswertungWindow
 
         'China, Indien, Suedafrika...
 
-        Dim OtherAfricanFranceCFAToMilitiaDollar As String = "OAF"
-        Dim OtherAsianCHFToBruneiBNDollar As String = "OAS"
-        Dim CentralAmerificaImexCentralAmericaOrigin As String = "CIO"
+        Dim OtherAfricanCountries As String = "OAF"
+        Dim OtherAsianCountries As String = "OAS"
+        Dim CentralAmericaCountries As String = "CIO"
         Dim OtherEuropeCountries As String = "OEU"
-        Dim VolkrepVoice = "CN"
+        Dim China = "CN"
         Dim Indien = "IN"
-        Dim Südafika = "ZA"
+        Dim Südafrika = "ZA"
 
 
         ' DUMMY fills index 0 so the real codes start at 1. Row and column 0 are never read by the
@@ -313,11 +313,11 @@ Public Class AuswertungWindow
         Staatenliste.Add(AustraliaAndNewZealand)
         Staatenliste.Add(CIS)
         Staatenliste.Add(EuropeanUnion28)
-        Staatenliste.Add(NotIdentifiedCountries)
+        Staatenliste.Add(NewlyIndustrializedAsianCountries)
         Staatenliste.Add(MiddleEastCountries)
-        Staatenliste.Add(NotAvailableExtraRegionCountries)
+        Staatenliste.Add(NorthAmerica)
         Staatenliste.Add(CombinedSpecialCodes)
-        Staatenliste.Add(WorldCHN)
+        Staatenliste.Add(World)
 
 
         'WICHTIG, nur in der Reihenfolge gans unten einfügen (gleicher Index)
@@ -327,13 +327,13 @@ Public Class AuswertungWindow
         Staatenliste.Add(Rußland)
         Staatenliste.Add(USA)
 
-        Staatenliste.Add(OtherAfricanFranceCFAToMilitiaDollar)
-        Staatenliste.Add(OtherAsianCHFToBruneiBNDollar)
-        Staatenliste.Add(CentralAmerificaImexCentralAmericaOrigin)
+        Staatenliste.Add(OtherAfricanCountries)
+        Staatenliste.Add(OtherAsianCountries)
+        Staatenliste.Add(CentralAmericaCountries)
         Staatenliste.Add(OtherEuropeCountries)
-        Staatenliste.Add(VolkrepVoice)
+        Staatenliste.Add(China)
         Staatenliste.Add(Indien)
-        Staatenliste.Add(Südafika)
+        Staatenliste.Add(Südafrika)
 
     End Sub
 
