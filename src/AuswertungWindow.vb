@@ -40,7 +40,7 @@ Public Class AuswertungWindow
         'Spaltenindex im Excel Suchen
         Dim IndexReporterCode As Integer = 0
         Dim IndexPartnerCode As Integer = 0
-        Dim IndexyValue As Integer = 0
+        Dim IndexValueCode As Integer = 0
 
         Dim Staatenliste As New List(Of String)
 
@@ -73,17 +73,17 @@ Public Class AuswertungWindow
                 ' Carried through the three column lookups, and each later lookup runs only if the
                 ' previous one found its column. GetReporterCodeNr relies on it starting False
                 ' because it does not reset it.
-                Dim ExcelSpaltenIndex As Boolean = False
+                Dim SpalteGefunden As Boolean = False
 
                 'Spaltenüberschrift aus Excel File suchen und Spaltenindex holen 
-                GetReporterCodeNr(XlSheet, IndexReporterCode, ExcelSpaltenIndex)
-                If ExcelSpaltenIndex Then
-                    GetPartnerCodeNr(XlSheet, IndexPartnerCode, ExcelSpaltenIndex)
+                GetReporterCodeNr(XlSheet, IndexReporterCode, SpalteGefunden)
+                If SpalteGefunden Then
+                    GetPartnerCodeNr(XlSheet, IndexPartnerCode, SpalteGefunden)
                 End If
-                If ExcelSpaltenIndex Then
-                    GetValueCodeNr(XlSheet, IndexyValue, ExcelSpaltenIndex)
+                If SpalteGefunden Then
+                    GetValueCodeNr(XlSheet, IndexValueCode, SpalteGefunden)
                 End If
-                If ExcelSpaltenIndex Then
+                If SpalteGefunden Then
 
                     'listeErstellen mit den fixen Staatenkürzeln
                     Call ListeErstellen(Staatenliste)
@@ -94,7 +94,7 @@ Public Class AuswertungWindow
                     Dim MatrixAuswertung(Staatenliste.Count, Staatenliste.Count) As String
 
                     'InterneMatrixbefuellen
-                    Call InterneMatrixbefuellen(XlSheet, IndexReporterCode, IndexPartnerCode, IndexyValue, Staatenliste, MatrixAuswertung)
+                    Call InterneMatrixbefuellen(XlSheet, IndexReporterCode, IndexPartnerCode, IndexValueCode, Staatenliste, MatrixAuswertung)
 
                     'Die Ausgabedatei DateiName-Auswertung.txt kommt in das gleiche Verzeichnis wie die Ausgangsdatei
                     Call AusgabeDateiName(PfadEingabeDatei)
