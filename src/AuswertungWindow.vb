@@ -348,7 +348,7 @@ Public Class AuswertungWindow
         TabCurrentRegion = worksheet.Range("A1")
         Dim TabAdresse As String = TabCurrentRegion.CurrentRegion.Address.ToString
 
-        Dim TabStringLength As Integer = TabAdresse.Length()
+        Dim LastRowStart As Integer = TabAdresse.Length()
         Dim LastRow As String = ""
 
         ' Finds the last "$" in the address, e.g. "$A$1:$Q$1234" has it at index 7, so the
@@ -356,14 +356,14 @@ Public Class AuswertungWindow
         ' row is read.
         For i = 1 To TabAdresse.Length - 1
             If TabAdresse(i) = "$" Then
-                TabStringLength = i + 1
+                LastRowStart = i + 1
             End If
         Next
 
-        If TabStringLength = TabAdresse.Length Then
+        If LastRowStart = TabAdresse.Length Then
             MsgBox("FEHLER - Letzte Eintrag in Excel-Tab konnte nicht ermittelt werden - Formatierung der Excel-Tab möglicherweise nicht korrekt")
         Else
-            LastRow = TabAdresse.Substring(TabStringLength)
+            LastRow = TabAdresse.Substring(LastRowStart)
         End If
 
         laenge = CInt(LastRow)
@@ -376,10 +376,10 @@ Public Class AuswertungWindow
     ''' </summary>
     Private Sub InterneMatrixbefuellen(ByVal worksheet As Excel.Worksheet, ByVal ReporterCode As Integer, ByVal PartnerCode As Integer, ByVal ValueCode As Integer, ByVal StaatenListe As List(Of String), ByRef InterneMatrix As String(,))
 
-        Dim TabLength_letzte_XyCell As Integer = 2
-        TabLaengeErmitteln(worksheet, TabLength_letzte_XyCell)
+        Dim TabLength_letzte_Zeile As Integer = 2
+        TabLaengeErmitteln(worksheet, TabLength_letzte_Zeile)
 
-        For x As Integer = 2 To TabLength_letzte_XyCell
+        For x As Integer = 2 To TabLength_letzte_Zeile
 
             ' A code not in StaatenListe gives IndexOf -1, and the array access with -1 throws,
             ' which aborts the whole evaluation.
