@@ -344,9 +344,7 @@ Public Class AuswertungWindow
     Private Sub TabLaengeErmitteln(ByVal worksheet As Excel.Worksheet, ByRef laenge As Integer)
 
         'zur Ermittlung der auszuwertenden Tabellentiefe
-        Dim TabCurrentRegion As Excel.Range
-        TabCurrentRegion = worksheet.Range("A1")
-        Dim TabAdresse As String = TabCurrentRegion.CurrentRegion.Address.ToString
+        Dim TabAdresse As String = worksheet.Range("A1").CurrentRegion.Address
 
         Dim LastRowStart As Integer = TabAdresse.Length()
         Dim LastRow As String = ""
@@ -602,7 +600,7 @@ Public Class AuswertungWindow
             writer.WriteLine(Export_Developing_To_DevelopedSTR & "% - Warenexporte von Entwicklungs- & Schwellenländer in Industrieländer")
             writer.WriteLine("-------")
             'Gesamtprozentzahl
-            writer.WriteLine(Test_Vier_STR.ToString & "%")
+            writer.WriteLine(Test_Vier_STR & "%")
 
             writer.WriteLine("")
             'Grafik
