@@ -402,7 +402,7 @@ Public Class AuswertungWindow
         Dim AuswertungsDatei As String = OpenFileDialog1.FileName
 
         Dim DateiPfad As String
-        Dim Suchstring As String
+        Dim Anhang As String
 
         Dim LastIndexPoint As Integer
 
@@ -418,9 +418,9 @@ Public Class AuswertungWindow
         Next
 
         DateiPfad = Strings.Left(AuswertungsDatei, LastIndexPoint)
-        Suchstring = "-Auswertung.txt"
+        Anhang = "-Auswertung.txt"
 
-        Pfad = DateiPfad + Suchstring
+        Pfad = DateiPfad + Anhang
 
     End Sub
 
